@@ -73,10 +73,11 @@ Public Class MDICommandHandler
 
    Private Sub Command_HelpRequested(ByVal sender As Object, ByVal e As HelpEventArgs)
       If Not String.IsNullOrEmpty(mchCurrentCommand) Then
-         ' Handled is copied from the HelpEventArgs; setting it in a CommandHelpRequested handler
-         ' does not update the original event.
+         ' Handled is copied from the HelpEventArgs and passed back after the CommandHelpRequested
+         ' handlers, so setting it there marks the original event handled.
          Dim args As New MDICommandHandlerHelpEventArgs(mchCurrentCommand, mchCurrentItem, e.MousePos, e.Handled)
          OnCommandHelpRequested(args)
+         e.Handled = args.Handled
       End If
    End Sub
 
@@ -337,7 +338,7 @@ Public Class MDICommandHandler
 
    Public ReadOnly Property CommandInfo(CommandName As String) As MDICommandInfo
       Get
-         If Not String.IsNullOrEmpty(mchCurrentCommand) Then SetStatusLabel(mchCurrentCommand)
+         If Not String.IsNullOrEmpty(mchCurrentCommand) Then SetStatusLabel(GetStatusText(mchCurrentCommand))
          If mchCommandDictionary.ContainsKey(CommandName) Then Return mchCommandDictionary(CommandName) Else Return Nothing
       End Get
    End Property
