@@ -192,7 +192,7 @@ Public Class MDICommandHandler
             If mchCommandDictionary(CommandName).Contains(Item) Then Return False
          Else
             Dim tempStatusText As String = ""
-            mchCommandDictionary.Add(CommandName, New MDICommandInfo(Me, tempStatusText, ""))
+            mchCommandDictionary.Add(CommandName, New MDICommandInfo(Me, CommandName, tempStatusText))
          End If
          mchCommandDictionary(CommandName).Add(Item)
          Return True
