@@ -139,8 +139,8 @@ Public Class mpfSample
         Beep()
 
         ' Show info about help request in the toolstrip and in the Debug output.
-        s = "HELP requested for item """ & CType(e, MDICommandHandlerEventArgs).CommandItem.Name & _
-            """, command """ & CType(e, MDICommandHandlerEventArgs).CommandName & """"
+        s = "HELP requested for item """ & e.CommandItem.Name & _
+            """, command """ & e.CommandName & """"
         Me.lblSample.Text = s
         Debug.WriteLine(s)
 
