@@ -191,8 +191,7 @@ Public Class MDICommandHandler
             ' AddChildItems runs again.
             If mchCommandDictionary(CommandName).Contains(Item) Then Return False
          Else
-            Dim tempStatusText As String = ""
-            mchCommandDictionary.Add(CommandName, New MDICommandInfo(Me, CommandName, tempStatusText))
+            mchCommandDictionary.Add(CommandName, New MDICommandInfo(Me, CommandName, ""))
          End If
          mchCommandDictionary(CommandName).Add(Item)
          Return True
@@ -353,19 +352,17 @@ Public Class MDICommandHandler
    Public ReadOnly Property CommandDictionary() As Dictionary(Of String, MDICommandInfo)
       Get
          '   Creates a copy of the command dictionary
-         Dim SourceDictionary As Dictionary(Of String, MDICommandInfo) = mchCommandDictionary
          Dim newDictionary As New Dictionary(Of String, MDICommandInfo)
-         For ii As Integer = 0 To SourceDictionary.Count - 1
-            newDictionary.Add(SourceDictionary.Keys(ii), SourceDictionary.Values(ii))
+         For ii As Integer = 0 To mchCommandDictionary.Count - 1
+            newDictionary.Add(mchCommandDictionary.Keys(ii), mchCommandDictionary.Values(ii))
          Next
          Return newDictionary
       End Get
    End Property
 
    Public Sub GetCommandsFromResources(ResourceManager As ResourceManager, Optional ByVal Clear As Boolean = False)
-      Dim InternalDictionary As Dictionary(Of String, MDICommandInfo) = mchCommandDictionary
       ' Without Clear, new texts are merged into the existing commands.
-      If Clear Then InternalDictionary.Clear()
+      If Clear Then mchCommandDictionary.Clear()
 
       '   Get the names of the commands from the resource file
       Dim rsSet As ResourceSet = ResourceManager.GetResourceSet(System.Globalization.CultureInfo.CurrentUICulture, True, True)
@@ -381,37 +378,32 @@ Public Class MDICommandHandler
                CommandName = CommandName.Substring(0, CommandName.Length - 4).Replace("_"c, " "c)
                ' Existing entries keep their item lists; only their text is replaced, and the
                ' label is refreshed if the command is current.
-               If InternalDictionary.ContainsKey(CommandName) Then
-                  InternalDictionary(CommandName).StatusLabelText = StatusText
+               If mchCommandDictionary.ContainsKey(CommandName) Then
+                  mchCommandDictionary(CommandName).StatusLabelText = StatusText
                   If CommandName = mchCurrentCommand AndAlso Not (mchStatusLabel Is Nothing) Then mchStatusLabel.Text = StatusText
                Else
-                  InternalDictionary.Add(CommandName, New MDICommandInfo(Me, CommandName, StatusText))
+                  mchCommandDictionary.Add(CommandName, New MDICommandInfo(Me, CommandName, StatusText))
                End If
             End If
          End If
       End While
-
-      InternalDictionary = Nothing
    End Sub
 
    Public Sub GetCommandsFromDictionary(StatusTextDictionary As Dictionary(Of String, String), Optional ByVal Clear As Boolean = False)
-      Dim InternalDictionary As Dictionary(Of String, MDICommandInfo) = mchCommandDictionary
-      If Clear Then InternalDictionary.Clear()
+      If Clear Then mchCommandDictionary.Clear()
       ' A null or empty source leaves the commands as they are, or empty if Clear was set.
       If (StatusTextDictionary Is Nothing) OrElse Not StatusTextDictionary.Any Then Return
 
       ' Retrieves the names of the commands from the dictionary
       For Each key As String In StatusTextDictionary.Keys
          Dim StatusText As String = StatusTextDictionary(key)
-         If InternalDictionary.ContainsKey(key) Then
-            InternalDictionary(key).StatusLabelText = StatusText
+         If mchCommandDictionary.ContainsKey(key) Then
+            mchCommandDictionary(key).StatusLabelText = StatusText
             If key = mchCurrentCommand AndAlso Not (mchStatusLabel Is Nothing) Then mchStatusLabel.Text = StatusText
          Else
-            InternalDictionary.Add(key, New MDICommandInfo(Me, key, StatusText))
+            mchCommandDictionary.Add(key, New MDICommandInfo(Me, key, StatusText))
          End If
       Next
-
-      InternalDictionary = Nothing
    End Sub
 
 
